@@ -1,0 +1,70 @@
+Namespace FenvoVia.PackandShip
+Partial Class frmMain
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents XtraTabControl1 As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents tabInit As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tabUserLogin As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar3 As DevExpress.XtraBars.Bar
+    Friend WithEvents bsiCoreStatus As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents bsiBarcodeStatus As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents bsiUser As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents bsiVersion As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents tabBarcode As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents Button3 As Button
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents bcContinue As DevExpress.XtraEditors.BarCodeControl
+    Friend WithEvents SimpleButton1 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents tabOpenSO As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents btnOpenSORefresh As Button
+    Friend WithEvents btnLogOut As Button
+    Friend WithEvents Button2 As Button
+    Friend WithEvents Button1 As Button
+    Friend WithEvents lblActivationKey As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ProgressPanel1 As DevExpress.XtraWaitForm.ProgressPanel
+    Friend WithEvents tabPackOrder As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents gcCarts As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvwCarts As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents GridColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn8 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents gcPackOrder As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvwPackOrder As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents GridColumn2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents gcPacking_ItemId As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn4 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn5 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn6 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn7 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents gcPacking_UPC As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents DefaultLookAndFeel1 As DevExpress.LookAndFeel.DefaultLookAndFeel
+    Friend WithEvents tabProcessPack As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents btnCompletePack As Button
+    Friend WithEvents btnCancelPack As Button
+    Friend WithEvents lblProcessStatus As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblPackOrderShipVia As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblPackOrderCustomer As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblPackOrderSalesOrder As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents GroupControl2 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents lblTranCmnt As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents btnProcessPack As Button
+    Friend WithEvents LayoutControl1 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem3 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem4 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents EmptySpaceItem1 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents EmptySpaceItem2 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents EmptySpaceItem3 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents tabPackSlip As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents barSalesOrderNo As DevExpress.XtraEditors.BarCodeControl
+    Friend WithEvents LayoutControl2 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents LayoutControlGroup2 As DevExpress.XtraLayout.LayoutControlGroup
+End Class
+End Namespace
