@@ -40,7 +40,7 @@ Namespace FenvoVia.PackandShip
             If DebugMode Then Exit Sub
             If mXRReport Is Nothing Then Return
 
-            Dim FilePath As String = Path.Combine(mReportFolder, $"{mXRReport.parOrderNumber.Value}_PackSlips_{DateTime.Now.ToString()}.pdf")
+            Dim FilePath As String = Path.Combine(mReportFolder, $"{mXRReport.parOrderNumber.Value}_PackSlips_{DateTime.Now:yyyy-MM-dd_HHmmss}.pdf")
             Try
                 With mXRReport.ExportOptions.Pdf
                     ' Compression and low JPEG quality keep the saved PDF small.
@@ -94,7 +94,7 @@ Namespace FenvoVia.PackandShip
                 End If
             End Try
 
-            FileName = $"{Report.parOrderNumber.Value}_PackSlips_{DateTime.Now}.pdf"
+            FileName = $"{Report.parOrderNumber.Value}_PackSlips_{DateTime.Now:yyyy-MM-dd_HHmmss}.pdf"
             ReportFullPath = Path.Combine(mReportFolder, FileName)
 
             ' A failed export is only logged; ReportFullPath is still returned and the slip is

@@ -24,7 +24,7 @@ Partial Public Class frmMain
     Else
       _activeScanner = Nothing
     End If
-    UpdateScannerStatus()
+    UpdateBarcodeStatus()
     AppLogger.LogMsg(LogLevel.Info, AppResources.ResourceStrings.GetString2(1570), New Object() {changedScanner.ScannerId, changedScanner.ModelNumber, changedScanner.SerialNumber, IIf(connected, AppResources.ResourceStrings.GetString2(1634), AppResources.ResourceStrings.GetString2(1656))})
   End Sub
 
@@ -176,14 +176,14 @@ Partial Public Class frmMain
           gcCarts.DataSource = Nothing
           gcPackOrder.DataSource = Nothing
         Case RunState.VerifyPack
-          lblProcessStatus.Text = String.Format(AppResources.ResourceStrings.GetString2(1888), activeOrder.SalesOrder.TranNo, activeOrder.SalesOrder.CustName, activeOrder.SalesOrder.ShipMethodId)
+          lblProcessStatus.Text = String.Format(AppResources.ResourceStrings.GetString2(1888), _currentOrder.SalesOrder.TranNo, _currentOrder.SalesOrder.CustName, _currentOrder.SalesOrder.ShipMethodId)
           btnProcessBack.Enabled = True
-          If activeOrder Is Nothing Then
+          If _currentOrder Is Nothing Then
             btnCancelPack.Enabled = True
             btnCompletePack.Enabled = False
           Else
-            activeOrder.Shipment.HasChanged(ShipmentType.Pack)
-            Dim isComplete As Boolean = activeOrder.Shipment.IsComplete(ShipmentType.Pack)
+            _currentOrder.Shipment.HasChanged(ShipmentType.Pack)
+            Dim isComplete As Boolean = _currentOrder.Shipment.IsComplete(ShipmentType.Pack)
             btnCancelPack.Enabled = True
             ' Completing the pack is only allowed once the pack shipment reports itself complete.
             ' Cancel stays available either way.
@@ -191,10 +191,10 @@ Partial Public Class frmMain
           End If
         Case RunState.PrintPackSlip
           ' The sales order number is shown both as a barcode and in the slip labels.
-          barSalesOrderNo.Text = activeOrder.SalesOrder.Formatted_SalesOrderNo
-          lblPackSlipSalesOrder.Text = AppResources.ResourceStrings.GetString2(1970) & activeOrder.SalesOrder.Formatted_SalesOrderNo
-          lblPackSlipCustomer.Text = AppResources.ResourceStrings.GetString2(2000) & activeOrder.SalesOrder.CustName
-          lblPackSlipShipVia.Text = AppResources.ResourceStrings.GetString2(2024) & activeOrder.SalesOrder.ShipMethodId
+          barSalesOrderNo.Text = _currentOrder.SalesOrder.Formatted_SalesOrderNo
+          lblPackSlipSalesOrder.Text = AppResources.ResourceStrings.GetString2(1970) & _currentOrder.SalesOrder.Formatted_SalesOrderNo
+          lblPackSlipCustomer.Text = AppResources.ResourceStrings.GetString2(2000) & _currentOrder.SalesOrder.CustName
+          lblPackSlipShipVia.Text = AppResources.ResourceStrings.GetString2(2024) & _currentOrder.SalesOrder.ShipMethodId
         Case RunState.Startup
       End Select
       ' This sits in the same Try as the state setup, so an exception there skips the tab switch.

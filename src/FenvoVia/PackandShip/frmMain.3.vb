@@ -36,7 +36,7 @@ Partial Public Class frmMain
                     CompleteBarcodePairing()
                 End If
             Case RunState.ScanCartList
-                If Regex.IsMatch(ScannedData, AppResources.ResourceStrings.GetString2(2206)) Then
+                If Regex.IsMatch(ScannedData, CartIdPattern) Then
                     Dim RowHandle As Integer = gvwCarts.LocateByValue(AppResources.ResourceStrings.GetString2(2390), ScannedData)
                     If RowHandle <> Integer.MinValue Then
                         Dim Cart As GalaxyCart = gvwCarts.GetRow(RowHandle)
@@ -130,7 +130,7 @@ Partial Public Class frmMain
                     ShowErrorAndReset(String.Format(AppResources.ResourceStrings.GetString2(3140), ScannedData), AppResources.ResourceStrings.GetString2(2802))
                 End If
             Case RunState.ScanCartToStart
-                If Regex.IsMatch(ScannedData, AppResources.ResourceStrings.GetString2(2206)) Then
+                If Regex.IsMatch(ScannedData, CartIdPattern) Then
                     Dim CartVerify As CartResponse = Nothing
                     If _coreClient.LookupCartbyCartId(ScannedData, CartVerify) Then
                         ' A ShipKey below 1 means the cart has no shipment to pack, so the loaded
@@ -272,7 +272,7 @@ Partial Public Class frmMain
 
             Case BarcodeDataType.RSS14
 
-                If Regex.IsMatch(BCD, AppResources.ResourceStrings.GetString2(3854)) Then
+                If Regex.IsMatch(BCD, Gtin14Pattern) Then
                     ' Drops the first two characters and keeps the next 14. The Substring relies
                     ' on the pattern match guaranteeing at least 16 characters, and it throws if
                     ' it gets fewer.

@@ -207,6 +207,29 @@ Partial Class frmMain
         bsiBarcodeStatus.ItemAppearance.Normal.BackColor = If(connected, Color.Green, Color.Red)
     End Sub
 
+    ''' <summary>
+    ''' Readies the form: the user list and the status bar. Mono sends no WM_ACTIVATEAPP, so the
+    ''' flag that WndProc keeps is set here by the same rule: an engine and an active scanner.
+    ''' </summary>
+    Private Sub InitializePackingApp()
+        If _userList Is Nothing Then _userList = New List(Of UserRecord)
+        If _barcodeEngine IsNot Nothing AndAlso _activeScanner IsNot Nothing Then _appActive = True
+        bsiVersion.Caption = Application.ProductVersion
+        UpdateUserStatus()
+        UpdateBarcodeStatus()
+    End Sub
+
+    ''' <summary>
+    ''' A pairing scan has connected the scanner: it becomes the active scanner, the last one
+    ''' listed as in InitializeScanner.
+    ''' </summary>
+    Private Sub CompleteBarcodePairing()
+        For Each item In _barcodeEngine.ConnectedScanners()
+            _activeScanner = item
+        Next
+        UpdateBarcodeStatus()
+    End Sub
+
     Private Sub ShowCommentsTab(sender As Object, e As EventArgs) Handles btnNotes.Click, btnPackSlipNotes.Click
         XtraTabControl1.SelectedTabPage = tabComments
     End Sub

@@ -123,7 +123,7 @@ Partial Public Class frmMain
 
         ' Both handlers are attached before Start so that status changes raised as the client
         ' starts are not missed.
-        AddHandler _coreClient.AuthenticationChanged, AddressOf OnCore_AuthenticationChanged
+        AddHandler _coreClient.AuthenticationChanged, AddressOf OnCoreAuthenticationChanged
         AddHandler _coreClient.ConnectionStatusChanged, AddressOf OnCoreConnectionStatusChanged
         _coreClient.Start()
 
