@@ -103,6 +103,10 @@ Namespace RenleTro.GalaxyTrack.FenvoVia.Core
             SyncLock _factoryLock
                 factory = _factory
             End SyncLock
+            ' A call from a form's thread must not hand the transport's completions to that thread,
+            ' which waits here for them: the call runs with no synchronization context.
+            Dim context As System.Threading.SynchronizationContext = System.Threading.SynchronizationContext.Current
+            System.Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
             Try
                 Dim channel As ICoreService = factory.CreateChannel()
                 Try
@@ -123,6 +127,8 @@ Namespace RenleTro.GalaxyTrack.FenvoVia.Core
                 SyncLock _factoryLock
                     If _factory Is factory Then _factory = _newFactory()
                 End SyncLock
+            Finally
+                System.Threading.SynchronizationContext.SetSynchronizationContext(context)
             End Try
             Return Not response.IsError
         End Function
