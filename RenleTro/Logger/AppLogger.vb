@@ -80,7 +80,7 @@ Namespace RenleTro.Logger
     End Class
 
     ''' <summary>
-    ''' Appends timestamped lines to a log file, by default PackandShip.log in the program's folder.
+    ''' Appends timestamped lines to PackandShip.log in the program's folder.
     ''' </summary>
     Public Class FileLogger
         Implements ILogger
@@ -89,16 +89,10 @@ Namespace RenleTro.Logger
         Private ReadOnly _level As LogLevel
         Private ReadOnly _path As String
 
-        Public Sub New(level As LogLevel, Optional filePath As String = Nothing)
+        Public Sub New(level As LogLevel)
             _level = level
-            _path = If(filePath, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PackandShip.log"))
+            _path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PackandShip.log")
         End Sub
-
-        Public ReadOnly Property FilePath As String
-            Get
-                Return _path
-            End Get
-        End Property
 
         Public ReadOnly Property Level As LogLevel Implements ILogger.Level
             Get
