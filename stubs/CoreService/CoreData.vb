@@ -1,3 +1,4 @@
+' STAND-IN of the company's Core service (see Program.vb): not the Core service itself.
 Imports System.IO
 Imports System.Xml.Serialization
 Imports RenleTro.GalaxyTrack.FenvoVia.Core
