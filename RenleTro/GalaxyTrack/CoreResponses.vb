@@ -54,7 +54,6 @@ Namespace RenleTro.GalaxyTrack.FenvoVia.Core
     <DataContract>
     Public Class ItemResponse
         Inherits CoreResponse
-        <DataMember> Public Property UPC As String
         <DataMember> Public Property ItemId As String
         <DataMember> Public Property ShortDesc As String
         ''' <summary>Units of the item in one scan of this UPC (12 for a case of twelve).</summary>

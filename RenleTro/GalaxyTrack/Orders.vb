@@ -49,7 +49,7 @@ Namespace RenleTro.GalaxyTrack.FenvoVia.Core
 
         Public ReadOnly Property Formatted_ShipToCityState As String
             Get
-                Return String.Join(", ", {ShipToCity, ShipToState}.Where(Function(s) Not String.IsNullOrWhiteSpace(s)))
+                Return JoinFilled(", ", ShipToCity, ShipToState)
             End Get
         End Property
 
@@ -237,8 +237,15 @@ Namespace RenleTro.GalaxyTrack.FenvoVia.Core
 
         ''' <summary>The address as printed on a slip, one part per line, empty parts left out.</summary>
         Public Function GetFormattedAddress() As String
-            Dim cityLine As String = String.Join(" ", {String.Join(", ", {City, State}.Where(Function(s) Not String.IsNullOrWhiteSpace(s))), PostalCode}.Where(Function(s) Not String.IsNullOrWhiteSpace(s)))
-            Return String.Join(Environment.NewLine, {Name, Line1, Line2, cityLine, Country}.Where(Function(s) Not String.IsNullOrWhiteSpace(s)))
+            Dim cityLine As String = JoinFilled(" ", JoinFilled(", ", City, State), PostalCode)
+            Return JoinFilled(Environment.NewLine, Name, Line1, Line2, cityLine, Country)
         End Function
     End Class
+
+    Friend Module Formatting
+        ''' <summary>The parts that are not blank, joined with the separator.</summary>
+        Friend Function JoinFilled(separator As String, ParamArray parts() As String) As String
+            Return String.Join(separator, parts.Where(Function(s) Not String.IsNullOrWhiteSpace(s)))
+        End Function
+    End Module
 End Namespace

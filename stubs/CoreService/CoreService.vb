@@ -49,7 +49,6 @@ Namespace CoreStandIn
             If found Is Nothing Then
                 r.SetError(ErrorCode.NotFound, String.Format("UPC {0} is not known to Core.", key))
             Else
-                r.UPC = found.Upc
                 r.ItemId = found.ItemId
                 r.ShortDesc = found.ShortDesc
                 r.ConversionFactor = found.ConversionFactor

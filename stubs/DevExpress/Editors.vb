@@ -107,22 +107,12 @@ Namespace DevExpress.XtraEditors
   End Class
 
   Public Class SimpleButtonImageOptions
-    Private ReadOnly _changed As Action
-    Private _image As Image
+    Inherits CaptionImageOptions
     Private _location As ImageLocation
 
     Friend Sub New(changed As Action)
-      _changed = changed
+      MyBase.New(changed)
     End Sub
-
-    Public Property Image As Image
-      Get
-        Return _image
-      End Get
-      Set(value As Image)
-        _image = value : _changed()
-      End Set
-    End Property
 
     ''' <summary>Kept, not drawn: the stand-in does not render SVG.</summary>
     Public Property SvgImage As Svg.SvgImage
@@ -210,7 +200,7 @@ Namespace DevExpress.XtraEditors
   End Class
 
   Public Class CaptionImageOptions
-    Private ReadOnly _changed As Action
+    Protected ReadOnly _changed As Action
     Private _image As Image
     Friend Sub New(changed As Action)
       _changed = changed
