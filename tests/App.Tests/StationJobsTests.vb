@@ -198,6 +198,10 @@ Public Class StationJobsTests
             station.Finish(done)
             Assert.Equal(4, filters.QtyPacked)
             Assert.Equal("SO_Pack_ScanAccept", station.Activities().Last())
+            ' Both "Qty Req'd" columns show the quantity to ship; the complete row turns green, an unpacked one stays yellow.
+            Dim shown As DataGridView = CType(station.Form.gcPackOrder.Controls(0), DataGridView)
+            Assert.Equal({"4", "4"}, station.Ui(Function() {shown.Rows(2).Cells(0).Value, shown.Rows(2).Cells(1).Value}))
+            Assert.Equal({Color.LimeGreen, Color.FromArgb(255, 255, 128)}, station.Ui(Function() {shown.Rows(2).DefaultCellStyle.BackColor, shown.Rows(3).DefaultCellStyle.BackColor}))
 
             done = doubleClick()
             Assert.Equal(Hidden(3962), station.AnswerMessage())

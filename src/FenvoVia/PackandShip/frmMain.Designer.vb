@@ -190,7 +190,7 @@ Partial Class frmMain
         Me.GridColumn2.Caption = "Qty Req'd"
         Me.GridColumn2.DisplayFormat.FormatString = "0"
         Me.GridColumn2.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
-        Me.GridColumn2.FieldName = "No. to Pack"
+        Me.GridColumn2.FieldName = "QtyToShip"
         Me.GridColumn2.Name = "No__to_Pack"
         Me.GridColumn2.Visible = True
         Me.GridColumn2.VisibleIndex = 0
@@ -929,7 +929,7 @@ Partial Class frmMain
         Me.GridColumn6.Caption = "Qty Req'd"
         Me.GridColumn6.DisplayFormat.FormatString = "0"
         Me.GridColumn6.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
-        Me.GridColumn6.FieldName = "No. to Pack"
+        Me.GridColumn6.FieldName = "QtyToShip"
         Me.GridColumn6.Name = "GridColumn6"
         Me.GridColumn6.Visible = True
         Me.GridColumn6.VisibleIndex = 1
