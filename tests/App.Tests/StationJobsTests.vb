@@ -237,6 +237,15 @@ Public Class StationJobsTests
 
     <Fact>
     Public Sub VerifyOffersCompleteOnlyForACompletePack()
+        ' PACK ORDER before any order is open: the verify screen shows, with nothing to complete.
+        Using station As New Station()
+            station.LogIn()
+            station.Ui(Sub() station.Form.XtraTabControl1.SelectedTabPage = station.Form.tabPackOrder)
+            station.Click(station.Form.btnProcessPack)
+            Assert.Equal("tabProcessPack", station.Tab)
+            Assert.False(station.Ui(Function() station.Form.btnCompletePack.Enabled))
+        End Using
+
         Using station As New Station()
             station.OpenOrder("TOTE-05")
             station.ToPackList()
@@ -293,6 +302,21 @@ Public Class StationJobsTests
             Assert.Equal(2, stored.Revision)
             Assert.Equal({"PackSlipPrinted", "PackCompleted"}, station.Activities().Skip(2))
         End Using
+
+        ' With no address in Core, no slip is built: the order is still updated, and nothing prints.
+        Using station As New Station()
+            station.Data.Orders(1).BillTo = Nothing
+            station.PackTote05()
+            station.Click(station.Form.btnProcessPack)
+            Dim done As ManualResetEventSlim = station.Begin(Sub() station.Form.btnCompletePack.PerformClick())
+            Assert.Equal("Sales order 0000104513 has no bill-to or ship-to address.", station.AnswerMessage())
+            station.Finish(done)
+            Assert.Equal("PrintPackSlip", station.State)
+            Assert.Equal(2, station.Data.Orders(1).Order.Revision)
+            station.Click(station.Form.btnReprintPackSlip)
+            Assert.Equal({"PackCompleted", "PackSlipReprinted"}, station.Activities().Skip(2))
+            Assert.Single(PackSlips("104513"))
+        End Using
     End Sub
 
     <Fact>
@@ -311,7 +335,9 @@ Public Class StationJobsTests
             Assert.Equal(Hidden(4594), station.AnswerMessage())
             station.Finish(done)
             Assert.Equal({0.0, 0.0}, station.Data.Orders(1).Order.Shipment.Items.Select(Function(i) i.QtyShipped))
-            Assert.Equal("PrintPackSlip", station.State)
+            ' The order is not packed in Core: the verify screen stays, and no completion is logged.
+            Assert.Equal("VerifyPack", station.State)
+            Assert.DoesNotContain("PackCompleted", station.Activities())
         End Using
     End Sub
 

@@ -176,12 +176,12 @@ Partial Public Class frmMain
           gcCarts.DataSource = Nothing
           gcPackOrder.DataSource = Nothing
         Case RunState.VerifyPack
-          lblProcessStatus.Text = String.Format(AppResources.ResourceStrings.GetString2(1888), _currentOrder.SalesOrder.TranNo, _currentOrder.SalesOrder.CustName, _currentOrder.SalesOrder.ShipMethodId)
           btnProcessBack.Enabled = True
           If _currentOrder Is Nothing Then
             btnCancelPack.Enabled = True
             btnCompletePack.Enabled = False
           Else
+            lblProcessStatus.Text = String.Format(AppResources.ResourceStrings.GetString2(1888), _currentOrder.SalesOrder.TranNo, _currentOrder.SalesOrder.CustName, _currentOrder.SalesOrder.ShipMethodId)
             _currentOrder.Shipment.HasChanged(ShipmentType.Pack)
             Dim isComplete As Boolean = _currentOrder.Shipment.IsComplete(ShipmentType.Pack)
             btnCancelPack.Enabled = True

@@ -50,7 +50,7 @@ Partial Class frmMain
             _packingSlip.GenericPackSlip = _currentOrder.SalesOrder.GenericPackSlip
         End If
         ' The slip prints before the order update is attempted. Completion is logged and the state
-        ' advances whatever UpdatePackOrder returns.
+        ' advances only when UpdatePackOrder succeeds; a failure stays on the verify screen.
         PrintPackSlip2(_packingSlip)
         updateResponse = Nothing
         If Not _coreClient.UpdatePackOrder(_currentOrder, updateResponse) Then
@@ -61,12 +61,15 @@ Partial Class frmMain
             Else
                 BigMessageBox.Show(updateResponse.ErrMsg, AppResources.ResourceStrings.GetString2(4702), MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
             End If
+            Return
         End If
         LogActivity(New UserActivity(UserActivity.ActivityType.PackCompleted, _currentUser.UserID, _currentOrder.SalesOrder.Formatted_SalesOrderNo, _currentOrder.SalesOrder.CustID))
         ChangeState(RunState.PrintPackSlip)
     End Sub
 
     Private Sub PrintPackSlip2(packSlip As PackingSlip)
+        ' No slip was built when the address lookup failed: there is nothing to print.
+        If packSlip Is Nothing Then Return
         Dim statusMessage As String = Nothing
         Dim printerName As String = Nothing
         Dim printed As Boolean = False
