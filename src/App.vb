@@ -50,4 +50,5 @@ Friend Class AppConfiguration
     Friend Property CompanyRoot As String = _settings("CompanyRoot")?.Value
     Friend Property DebugMode As Boolean = Boolean.Parse(If(_settings("DebugMode")?.Value, "False"))
     Friend Property ActivationServiceUrl As String = _settings("ActivationServiceUrl")?.Value
+    Friend Property PinHashKey As String = _settings("PinHashKey")?.Value
 End Class

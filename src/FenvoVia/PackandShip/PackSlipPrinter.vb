@@ -57,7 +57,7 @@ Namespace FenvoVia.PackandShip
                 End With
 
             Catch ex As Exception
-
+                AppLogger.LogMsg(LogLevel.ERROR, "Failed to export Pack Slip as PDF:", ex.ToString)
             End Try
 
             ' Printing runs whether or not the export succeeded.

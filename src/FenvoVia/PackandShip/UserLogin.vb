@@ -108,7 +108,7 @@ Public Class UserLogin
 
     Private Sub PinPad1_PinEntered(ByVal sender As Object, ByVal e As PinPad.PinEnteredEventArgs) Handles PinPad1.PinEntered
         RaiseEvent PinEntered(sender, e)
-        Dim pin As String = RenleTro.Utility.Security.EncryptStringHMACSHA256AsBase64(e.Pin, "SecureThisPass")
+        Dim pin As String = RenleTro.Utility.Security.EncryptStringHMACSHA256AsBase64(e.Pin, App.Configuration.PinHashKey)
         'Check for pin/user match
         If mSelectedUser IsNot Nothing Then
             If mSelectedUser.UserPin = pin Then

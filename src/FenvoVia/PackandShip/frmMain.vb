@@ -26,7 +26,7 @@ Partial Public Class frmMain
     ''' TOTE or PAL followed by -NN. NN runs from 01 to 199, so CART-07-A and TOTE-150 match, but
     ''' CART-7-A and PAL-200 do not.
     ''' </summary>
-    Const CartIdPattern As String = "^(CART-(0[1-9]|[1-9][0-9]|1[0-9]{2})-[A|B]|(BSKT|TOTE|PAL)-(0[1-9]|[1-9][0-9]|1[0-9]{2}))$"
+    Const CartIdPattern As String = "^(CART-(0[1-9]|[1-9][0-9]|1[0-9]{2})-[AB]|(BSKT|TOTE|PAL)-(0[1-9]|[1-9][0-9]|1[0-9]{2}))$"
     ''' <summary>
     ''' Requires the GS1 "01" prefix followed by 14 digits. Only the start is anchored, so further
     ''' data after the GTIN, such as "0100012345678905" followed by more GS1 fields, still matches.
