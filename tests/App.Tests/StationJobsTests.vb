@@ -225,7 +225,7 @@ Public Class StationJobsTests
             station.Click(station.Form.btnCancelPack)
             station.Finish(station.Scan("CART-01-A"))
             station.Click(station.Form.btnCommentsContinue)
-            station.Ui(Sub() station.Form._pdfBackTimer2.Interval = 200)
+            station.Ui(Sub() station.Form._pdfBackTimer.Interval = 200)
             station.Click(station.Form.btnInstructions)
             Assert.Equal("tabPDFViewer", station.Tab)
             Assert.Equal(Path.Combine(station.Folder, "104512.pdf"), station.Ui(Function() station.Form.PdfViewer1.Text))

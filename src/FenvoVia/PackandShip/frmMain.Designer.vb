@@ -122,7 +122,7 @@ Partial Class frmMain
         Me.PdfViewer1 = New DevExpress.XtraPdfViewer.PdfViewer
         Me.DefaultLookAndFeel1 = New DevExpress.LookAndFeel.DefaultLookAndFeel(Me.components)
         Me.EmptySpaceItem5 = New DevExpress.XtraLayout.EmptySpaceItem
-        Me._pdfBackTimer2 = New System.Windows.Forms.Timer(Me.components)
+        Me._pdfBackTimer = New System.Windows.Forms.Timer(Me.components)
         CType(Me.XtraTabControl1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.XtraTabControl1.SuspendLayout()
         Me.tabInit.SuspendLayout()
@@ -1341,9 +1341,9 @@ Partial Class frmMain
         Me.EmptySpaceItem5.Size = New System.Drawing.Size(330, 343)
         Me.EmptySpaceItem5.TextSize = New System.Drawing.Size(0, 0)
         '
-        '_pdfBackTimer2
+        '_pdfBackTimer
         '
-        Me._pdfBackTimer2.Interval = 10000
+        Me._pdfBackTimer.Interval = 10000
         '
         'frmMain
         '

@@ -5,10 +5,6 @@ Namespace FenvoVia.PackandShip
 Partial Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private _currentOrder As GalaxyOrder
-
-    'Required by the Windows Form Designer
-
     Private Sub OnScanPackListClick(sender As Object, e As EventArgs) Handles btnProcessBack.Click
         ChangeState(RunState.ScanPackList)
     End Sub
@@ -51,7 +47,7 @@ Partial Class frmMain
         End If
         ' The slip prints before the order update is attempted. Completion is logged and the state
         ' advances only when UpdatePackOrder succeeds; a failure stays on the verify screen.
-        PrintPackSlip2(_packingSlip)
+        PrintPackSlip(_packingSlip)
         updateResponse = Nothing
         If Not _coreClient.UpdatePackOrder(_currentOrder, updateResponse) Then
             ' A concurrency conflict gets its own formatted message. Every other failure shows the
@@ -67,12 +63,12 @@ Partial Class frmMain
         ChangeState(RunState.PrintPackSlip)
     End Sub
 
-    Private Sub PrintPackSlip2(packSlip As PackingSlip)
+    Private Sub PrintPackSlip(packSlip As PackingSlip)
         ' No slip was built when the address lookup failed: there is nothing to print.
         If packSlip Is Nothing Then Return
-        Dim statusMessage As String = Nothing
-        Dim printerName As String = Nothing
-        Dim printed As Boolean = False
+        Dim reportFullPath As String = Nothing
+        Dim fileName As String = Nothing
+        Dim localCopy As Boolean = False
         Using report As New rptPackSlip()
             report.parShipDate.Value = packSlip.ShipDate
             report.parCustomerNumber.Value = packSlip.CustomerNumber
@@ -84,10 +80,10 @@ Partial Class frmMain
             ' IIf evaluates both resource lookups before choosing one.
             report.parOrderComplete.Value = IIf(packSlip.OrderComplete, AppResources.ResourceStrings.GetString2(4752), AppResources.ResourceStrings.GetString2(4784))
             report.DataSource = packSlip.LineItems
-            PackSlipPrinter.Run(report, printerName, statusMessage, printed)
-            ' The entry records printerName, statusMessage and printed as they stand after Run. It
+            PackSlipPrinter.Run(report, fileName, reportFullPath, localCopy)
+            ' The entry records fileName, reportFullPath and localCopy as they stand after Run. It
             ' is written whether or not the slip printed.
-            LogActivity(New UserActivity(UserActivity.ActivityType.PackSlipPrinted, _currentUser.UserID, _currentOrder.SalesOrder.Formatted_SalesOrderNo, _currentOrder.SalesOrder.CustID, String.Format(AppResources.ResourceStrings.GetString2(4824), printerName, statusMessage, printed)))
+            LogActivity(New UserActivity(UserActivity.ActivityType.PackSlipPrinted, _currentUser.UserID, _currentOrder.SalesOrder.Formatted_SalesOrderNo, _currentOrder.SalesOrder.CustID, String.Format(AppResources.ResourceStrings.GetString2(4824), fileName, reportFullPath, localCopy)))
         End Using
     End Sub
 
@@ -101,7 +97,7 @@ Partial Class frmMain
     ''' </summary>
     Private Sub OnReprintClick(sender As Object, e As EventArgs) Handles btnReprintPackSlip.Click
         LogActivity(New UserActivity(UserActivity.ActivityType.PackSlipReprinted, _currentUser.UserID, _currentOrder.SalesOrder.Formatted_SalesOrderNo, _currentOrder.SalesOrder.CustID))
-        PrintPackSlip2(_packingSlip)
+        PrintPackSlip(_packingSlip)
     End Sub
 
     Private Function LogActivity(activity As UserActivity) As Boolean
@@ -259,7 +255,7 @@ Partial Class frmMain
             btnPDFViewerBACK.Enabled = False
             ' The back button stays disabled until the timer's first tick, which blocks an
             ' immediate return from the viewer.
-            _pdfBackTimer2.Enabled = True
+            _pdfBackTimer.Enabled = True
             Return
         End If
         ' Without a loaded order, the stored PDF error text is shown instead of the viewer.
@@ -277,10 +273,10 @@ Partial Class frmMain
         ChangeState(RunState.BarcodePair)
     End Sub
 
-    Private Sub OnPdfBackTimerTick(sender As Object, e As EventArgs) Handles _pdfBackTimer2.Tick
+    Private Sub OnPdfBackTimerTick(sender As Object, e As EventArgs) Handles _pdfBackTimer.Tick
         btnPDFViewerBACK.Enabled = True
         ' The timer disables itself, so it re-enables the button only once per viewing.
-        _pdfBackTimer2.Enabled = False
+        _pdfBackTimer.Enabled = False
     End Sub
 
     Protected Overrides Sub WndProc(ByRef msg As Message)

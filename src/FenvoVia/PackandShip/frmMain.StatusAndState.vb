@@ -7,9 +7,6 @@ Namespace FenvoVia.PackandShip
 Partial Public Class frmMain
   Inherits DevExpress.XtraEditors.XtraForm
 
-
-  Private activeOrder As GalaxyOrder
-
   ''' <summary>
   ''' Scanner events can arrive off the UI thread. This re-posts the call with BeginInvoke and
   ''' returns, so the rest only runs on the UI thread.

@@ -44,7 +44,7 @@ Partial Public Class frmMain
     Private _userList As List(Of UserRecord)
     Private _currentUser As UserRecord
     Private _carts As List(Of GalaxyCart)
-    Private currentOrder As GalaxyOrder
+    Private _currentOrder As GalaxyOrder
     Private _packingSlip As PackingSlip
     Private _isOrderLoaded As Boolean
     Private _pdfErrorMessage As String
@@ -88,7 +88,7 @@ Partial Public Class frmMain
     Friend WithEvents picPairingBarcode As DevExpress.XtraEditors.PictureEdit
     Friend WithEvents btnPairBarcode As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
-    Friend WithEvents _pdfBackTimer2 As Timer
+    Friend WithEvents _pdfBackTimer As Timer
     Friend WithEvents lblShipToOrder As DevExpress.XtraLayout.SimpleLabelItem
 
 #Region "MainForm Overrides"
