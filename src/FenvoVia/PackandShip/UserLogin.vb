@@ -40,7 +40,7 @@ Public Class UserLogin
 
     Public Sub ClearSelected()
         mSelectedUser = Nothing
-        ClearSelectedUser(mSelectedUser)
+        ShowSelectedUser(mSelectedUser)
         tcUserList.SelectedItem = Nothing
     End Sub
 
@@ -164,10 +164,10 @@ Public Class UserLogin
 
     Private Sub tcUserList_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.TileItemEventArgs) Handles tcUserList.ItemClick
         mSelectedUser = FindUserById(e.Item.Id)
-        ClearSelectedUser(mSelectedUser)
+        ShowSelectedUser(mSelectedUser)
     End Sub
 
-    Private Sub ClearSelectedUser(ByVal User As UserRecord)
+    Private Sub ShowSelectedUser(ByVal User As UserRecord)
 
         PinPad1.ClearPin()
 

@@ -19,7 +19,7 @@ Partial Class frmMain
         ChangeState(RunState.ScanCartToStart)
     End Sub
 
-    Private Sub OnPackOrderClick(sender As Object, e As EventArgs) Handles btnCompletePack.Click
+    Private Sub OnCompletePackClick(sender As Object, e As EventArgs) Handles btnCompletePack.Click
         Dim addressResponse As BillToShipToAddressResponse
         Dim updateResponse As CoreResponse
         addressResponse = Nothing
@@ -202,7 +202,7 @@ Partial Class frmMain
         End If
         Dim caption As String = String.Format(AppResources.ResourceStrings.GetString2(5186), If(connected, AppResources.ResourceStrings.GetString2(5234), AppResources.ResourceStrings.GetString2(5214)))
         bsiBarcodeStatus.Caption = caption
-        bsiBarcodeStatus.ItemAppearance.Normal.ForeColor = If(connected, Color.White, Color.White)
+        bsiBarcodeStatus.ItemAppearance.Normal.ForeColor = Color.White
         bsiBarcodeStatus.ItemAppearance.Normal.BackColor = If(connected, Color.Green, Color.Red)
     End Sub
 
@@ -265,7 +265,7 @@ Partial Class frmMain
     ''' <summary>
     ''' This returns to the tab for the current state and leaves the state unchanged.
     ''' </summary>
-    Private Sub OnStateTabRefresh(sender As Object, e As EventArgs) Handles btnPDFViewerBACK.Click
+    Private Sub OnPdfViewerBackClick(sender As Object, e As EventArgs) Handles btnPDFViewerBACK.Click
         XtraTabControl1.SelectedTabPage = GetTabControlPageForState(_currentRunState)
     End Sub
 

@@ -71,7 +71,7 @@ Partial Public Class frmMain
                 If _coreClient.LookupItemByUPC(ScannedData, Item) Then
                     Dim ItemRows As List(Of GalaxyShipmentItem) = GetPackRowsByItemId(Item.ItemId)
                     If ItemRows IsNot Nothing AndAlso ItemRows.Count > 0 Then
-                        Dim WrongRow As GalaxyShipmentItem = Nothing
+                        Dim FittingRow As GalaxyShipmentItem = Nothing
                         Dim FoundItemActual As String = Item.ItemId
                         Dim RollingTotal As Double = 0.0
                         Dim UPCConvFactor As Double = Item.ConversionFactor
@@ -82,13 +82,13 @@ Partial Public Class frmMain
                             ' 9, so the scan is refused. Rows of 5 and 10 reach 15, so the scan is
                             ' accepted.
                             If RollingTotal >= UPCConvFactor Then
-                                WrongRow = Row
+                                FittingRow = Row
                                 Exit For
                             End If
                         Next
                         ' Nothing here means the rows together have less left to pack than one UPC
                         ' unit holds, so nothing is packed.
-                        If WrongRow Is Nothing Then
+                        If FittingRow Is Nothing Then
                             DisableScanning(True)
                             ' A factor above 1 means the UPC is a multi-unit pack, so the message
                             ' includes the factor.
@@ -312,22 +312,21 @@ Partial Public Class frmMain
         Dim Amount As Integer = 0
 
 
-        Dim ObRec As GalaxyShipmentItem = View.GetFocusedRow
-        Dim ObRec2 As GalaxyShipmentItem = View.GetRow(SelectedRows(0))
+        Dim SelectedItem As GalaxyShipmentItem = View.GetRow(SelectedRows(0))
 
         ' Completed rows cannot take more quantity. The double-click is refused and logged.
-        If ObRec2.IsComplete(ShipmentType.PackingList) Then
+        If SelectedItem.IsComplete(ShipmentType.PackingList) Then
             '' No OK for those that are complete.
-            BigMessageBox.Show(String.Format(AppResources.ResourceStrings.GetString2(3962), ObRec2.ItemID), AppResources.ResourceStrings.GetString2(4036), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
-            AppLogger.LogMsg(LogLevel.Info, AppResources.ResourceStrings.GetString2(4068) + ObRec2.ToString)
+            BigMessageBox.Show(String.Format(AppResources.ResourceStrings.GetString2(3962), SelectedItem.ItemID), AppResources.ResourceStrings.GetString2(4036), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+            AppLogger.LogMsg(LogLevel.Info, AppResources.ResourceStrings.GetString2(4068) + SelectedItem.ToString)
             Exit Sub
         Else
-            AppLogger.LogMsgUncond(LogLevel.Info, AppResources.ResourceStrings.GetString2(4156), _currentUser.ToString, ObRec2.ToString)
+            AppLogger.LogMsgUncond(LogLevel.Info, AppResources.ResourceStrings.GetString2(4156), _currentUser.ToString, SelectedItem.ToString)
 
             '' Changed 23Aug2021 - Pack with quantity instead of scanning UPC items
 
             Using frmKeypad1 As New frmKeypad
-                frmKeypad1.Caption = String.Format(AppResources.ResourceStrings.GetString2(4226), ObRec2.ItemID)
+                frmKeypad1.Caption = String.Format(AppResources.ResourceStrings.GetString2(4226), SelectedItem.ItemID)
 
 
                 Dim bc As DialogResult = frmKeypad1.ShowDialog
@@ -335,16 +334,16 @@ Partial Public Class frmMain
                 If bc = DialogResult.OK Then
                     Amount = frmKeypad1.InputAsInt
                     ''This prevents over packing an item
-                    If Amount > ObRec2.QtyToPack Then
-                        BigMessageBox.Show(String.Format(AppResources.ResourceStrings.GetString2(4272), Amount, ObRec2.QtyToPack.ToString(AppResources.ResourceStrings.GetString2(4378))), AppResources.ResourceStrings.GetString2(4384), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                    If Amount > SelectedItem.QtyToPack Then
+                        BigMessageBox.Show(String.Format(AppResources.ResourceStrings.GetString2(4272), Amount, SelectedItem.QtyToPack.ToString(AppResources.ResourceStrings.GetString2(4378))), AppResources.ResourceStrings.GetString2(4384), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
 
                     Else
 
                         ''Increment the QtyPacked field
-                        With ObRec2
+                        With SelectedItem
                             .QtyPacked += Amount
                             gvwPackOrder.RefreshData()
-                            LogActivity(New UserActivity(UserActivity.ActivityType.SO_Pack_ScanAccept, _currentUser.UserID, _currentOrder.SalesOrder.Formatted_SalesOrderNo, _currentOrder.SalesOrder.CustID, String.Format(AppResources.ResourceStrings.GetString2(4422), ObRec2.ItemID, Amount)))
+                            LogActivity(New UserActivity(UserActivity.ActivityType.SO_Pack_ScanAccept, _currentUser.UserID, _currentOrder.SalesOrder.Formatted_SalesOrderNo, _currentOrder.SalesOrder.CustID, String.Format(AppResources.ResourceStrings.GetString2(4422), SelectedItem.ItemID, Amount)))
                         End With
                     End If
                 End If

@@ -114,10 +114,10 @@ Partial Public Class frmMain
 
         'Find the current Activation Key.
         '-----------------------------------------------
-        Dim _macId As String = HardwareID.GetHardwareID(True, False, True, True, False, False)
+        Dim stationHardwareId As String = HardwareID.GetHardwareID(True, False, True, True, False, False)
 
-        _coreClient = New CoreClientControl(App.Configuration.CoreEndPointName, _macId)
-        lblActivationKey.Text = _macId
+        _coreClient = New CoreClientControl(App.Configuration.CoreEndPointName, stationHardwareId)
+        lblActivationKey.Text = stationHardwareId
 
         AppLogger.Add(New FileLogger(LogLevel.Error))
 
@@ -128,8 +128,8 @@ Partial Public Class frmMain
         _coreClient.Start()
 
         ' Registers the skins held in this assembly with the DevExpress skin manager.
-        Dim __assembly As Reflection.Assembly = Reflection.Assembly.GetAssembly(GetType(frmMain))
-        DevExpress.Skins.SkinManager.Default.RegisterAssembly(__assembly)
+        Dim skinAssembly As Reflection.Assembly = Reflection.Assembly.GetAssembly(GetType(frmMain))
+        DevExpress.Skins.SkinManager.Default.RegisterAssembly(skinAssembly)
     End Sub
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
         MyBase.OnFormClosing(e)
