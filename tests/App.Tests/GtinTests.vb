@@ -1,7 +1,7 @@
 Imports RenleTro
 Imports Xunit
 
-''' <summary>The GTIN rules the scan job relies on: check digit, lengths, GTIN-14 form, UPC-E expansion.</summary>
+''' <summary>The GTIN rules that item scans rely on: check digit, lengths, GTIN-14 form, UPC-E expansion.</summary>
 Public Class GtinTests
 
     <Theory>

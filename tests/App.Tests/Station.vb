@@ -13,7 +13,7 @@ Imports RenleTro.Zebra.BarcodeEngine
 Imports Xunit
 
 ''' <summary>
-''' The station for the job tests: frmMain created and shown on a UI thread of its own, where the
+''' The station for the tests: frmMain created and shown on a UI thread of its own, where the
 ''' licence gate ends OnLoad early, then joined as OnLoad does after the gate, against the Core
 ''' stand-in hosted on a free loopback port and the scanner stand-in. Modal boxes are answered
 ''' from the test thread while the UI thread waits in them.

@@ -11,7 +11,7 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The station's jobs through frmMain as the program joins it, behind the licence gate.
+''' The station's work through frmMain as the program wires it up, behind the licence gate.
 ''' </summary>
 Public Class StationJobsTests
 
